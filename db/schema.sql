@@ -38,4 +38,4 @@ INSERT INTO [CompanyBranchDictionary] VALUES (1, 1, 'AR', 'فرع أبوظبي')
 INSERT INTO [CompanyBranchContactDictionary] VALUES (1, 1, 'AR', 'شارع الكورنيش، أبوظبي'),
     (2, 1, 'EN', 'Corniche Street, Abu Dhabi'), (3, 2, 'AR', 'ميدان التحرير، القاهرة'), (4, 2, 'EN', 'Tahrir Square, Cairo');
 INSERT INTO [HomeSection] VALUES (1, 'عروض', 'Offers', 1, 1, 1, 1, 0, 1), (2, 'فنادق', 'Hotels & Resorts', 2, 2, 1, 0, 1, 0),
-    (3, 'رحلات', 'Trips', 3, 3, 0, 1, 0, 0);
+    (3, 'رحلات', 'Trips', 3, 3, 0, 1, 0, 0), (4, 'رحلات بحرية', 'Cruises', 4, 4, 1, 1, 0, 0);
