@@ -12,10 +12,16 @@ Public Class AspNetMaker9_Travel_System_Centralized
     Public Shared sLookupTblFilter As String = ""
 
     Protected Language As New cLanguage
+    Protected PageObj As cPageObj
     Protected emptywrk As Boolean
     Protected alwrk As ArrayList
     Protected odwrk As OrderedDictionary
     Protected selwrk As String
+
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        PageObj.Page_Main()
+        MyBase.OnLoad(e)
+    End Sub
 
     ' Text for inside a double-quoted JavaScript string
     Public Shared Function ew_JsEncode2(ByVal val As Object) As String

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' What a page does with its table: its message and its end.
 ''' </summary>
-Public Class cPageObj
+Public MustInherit Class cPageObj
 
     Public ReadOnly Table As cTable
     Public Message As String = ""
@@ -9,6 +9,9 @@ Public Class cPageObj
     Public Sub New(ByVal table As cTable)
         Me.Table = table
     End Sub
+
+    ' Does the page's work when it loads: reads the request, changes the database
+    Public MustOverride Sub Page_Main()
 
     ' These pages have no header or footer text
     Public Sub ShowPageHeader()
@@ -53,7 +56,7 @@ Public Class cEditPage
         Me.Details = details
     End Sub
 
-    Public Sub Page_Main()
+    Public Overrides Sub Page_Main()
         Dim request As HttpRequest = HttpContext.Current.Request
         Dim posted As Boolean = request.Form("a_edit") = "U"
         If posted Then
@@ -108,7 +111,7 @@ Public Class cDeletePage
         End Get
     End Property
 
-    Public Sub Page_Main()
+    Public Overrides Sub Page_Main()
         Dim request As HttpRequest = HttpContext.Current.Request
         Dim keys As String() = If(request.HttpMethod = "POST", request.Form, request.QueryString).GetValues("key_m")
         RecKeys.AddRange(If(If(keys, request.QueryString.GetValues(Table.KeyField.FldVar)), New String() {}))
@@ -141,9 +144,8 @@ Public Class ApplicationServicesedit
     Protected ApplicationServices As New cApplicationServices
     Protected ApplicationServices_edit As New cEditPage(ApplicationServices)
 
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        ApplicationServices_edit.Page_Main()
-        MyBase.OnLoad(e)
+    Public Sub New()
+        PageObj = ApplicationServices_edit
     End Sub
 
 End Class
@@ -158,9 +160,8 @@ Public Class CompanyBranchedit
     Protected sSqlWrk As String
     Protected sWhereWrk As String
 
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        CompanyBranch_edit.Page_Main()
-        MyBase.OnLoad(e)
+    Public Sub New()
+        PageObj = CompanyBranch_edit
     End Sub
 
 End Class
@@ -171,9 +172,8 @@ Public Class HomeSectiondelete
     Protected HomeSection As New cHomeSection
     Protected HomeSection_delete As New cDeletePage(HomeSection)
 
-    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-        HomeSection_delete.Page_Main()
-        MyBase.OnLoad(e)
+    Public Sub New()
+        PageObj = HomeSection_delete
     End Sub
 
 End Class
