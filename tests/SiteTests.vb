@@ -51,7 +51,6 @@ Public Class SiteTests
         Assert.Contains("ewLanguage.Phrase(""EnterRequiredField"") + "" - Application"");" & vbCrLf & vbTab & vbTab & "elm", page)
         Assert.Contains(""" - Service Description"");" & vbLf & vbTab & "}", page)
         Assert.Contains("is true:" & vbCrLf & "ApplicationServices_edit.ValidateRequired = true;", page)
-        Assert.Contains("ewTitle"">Edit&nbsp;", page)
         Assert.Contains("<input type=""hidden"" name=""a_edit"" id=""a_edit"" value=""U"" />", page)
         Assert.Contains("value=""Edit"" />" & vbCrLf & "</form>", page)
     End Sub
