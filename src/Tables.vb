@@ -160,7 +160,7 @@ Public Class cDetailTable
     Inherits cTable
 
     Public DetailEdit As Boolean
-    Public DetailParms As String = "a=gridedit"
+    Public DetailParms As String = "a=gridedit" ' the grid's mode: its rows are edited in the branch form
     Public ReadOnly ID As cField = Field("ID", "ID")
     Public ReadOnly BranchID As cField = Field("BranchID", "Branch")
     Public ReadOnly Lang As cField = Field("Language", "Language")
@@ -171,11 +171,10 @@ Public Class cDetailTable
         Text = Field(textField, textField)
     End Sub
 
-    ' Writes the grid of the branch in the query string; in grid edit mode each text is an
-    ' input, holding what was posted when the branch's save was cancelled
+    ' Writes the grid of the branch in the query string, each text an input that holds what was
+    ' posted when the branch's save was cancelled
     Public Sub RenderGrid(ByVal context As HttpContext)
         Dim request As HttpRequest = context.Request, w As HttpResponse = context.Response
-        Dim edit As Boolean = request.QueryString("a") = "gridedit"
         Dim rows As DataTable = ew_Execute("SELECT * FROM [dbo].[" & TableName & "] WHERE [BranchID] = @p0 ORDER BY [Language]", request.QueryString("BranchID"))
         w.Write("<p class=""aspnetmaker ewTitle"">" & TableCaption & "</p>" & vbCrLf & "<table cellspacing=""0"" class=""ewTable ewTableSeparate"">" & vbCrLf)
         w.Write("<tr class=""ewTableHeader""><td>" & Lang.FldCaption & "</td><td>" & Text.FldCaption & "</td></tr>" & vbCrLf)
@@ -184,18 +183,13 @@ Public Class cDetailTable
             i += 1
             LoadRowValues(rs)
             If request.QueryString("mastereventcancelled") = "1" Then Text.CurrentValue = request.Form("x" & i & "_" & Text.FldVar)
-            Dim value As String = ew_HtmlEncode(Text.CurrentValue)
             w.Write("<tr><td>" & ew_HtmlEncode(Lang.CurrentValue) & "</td><td>")
-            If edit Then
-                w.Write("<input type=""hidden"" name=""x" & i & "_ID"" value=""" & ew_HtmlEncode(ID.CurrentValue) & """ />")
-                w.Write("<input type=""text"" name=""x" & i & "_" & Text.FldVar & """ size=""30"" value=""" & value & """ />")
-            Else
-                w.Write(value)
-            End If
+            w.Write("<input type=""hidden"" name=""x" & i & "_ID"" value=""" & ew_HtmlEncode(ID.CurrentValue) & """ />")
+            w.Write("<input type=""text"" name=""x" & i & "_" & Text.FldVar & """ size=""30"" value=""" & ew_HtmlEncode(Text.CurrentValue) & """ />")
             w.Write("</td></tr>" & vbCrLf)
         End While
         w.Write("</table>" & vbCrLf)
-        If edit Then w.Write("<input type=""hidden"" name=""key_count"" value=""" & rows.Rows.Count & """ />" & vbCrLf)
+        w.Write("<input type=""hidden"" name=""key_count"" value=""" & rows.Rows.Count & """ />" & vbCrLf)
     End Sub
 
     ' Saves the texts of the grid rows posted with the branch form
