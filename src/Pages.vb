@@ -24,6 +24,13 @@ Public MustInherit Class cPageObj
         If Message <> "" Then HttpContext.Current.Response.Write("<p class=""ewMessage"">" & ew_HtmlEncode(Message) & "</p>" & vbCrLf)
     End Sub
 
+    ' Sets what each field of the table shows
+    Public Sub RenderRow()
+        For Each fld As cField In Table.Fields
+            fld.Render()
+        Next
+    End Sub
+
     ' Sends the browser to url and ends the response here
     Public Sub Page_Terminate(ByVal url As String)
         HttpContext.Current.Response.Redirect(url)
@@ -75,9 +82,7 @@ Public Class cEditPage
             If Execute(Sub() Save(request.Form)) Then Page_Terminate(Table.ReturnUrl)
             Table.EventCancelled = True
         End If
-        For Each fld As cField In Table.Fields
-            fld.Render()
-        Next
+        RenderRow()
     End Sub
 
     Private Sub Save(ByVal form As NameValueCollection)
@@ -128,12 +133,6 @@ Public Class cDeletePage
 
     Public Sub LoadRowValues(ByVal rs As IDataRecord)
         Table.LoadRowValues(rs)
-    End Sub
-
-    Public Sub RenderRow()
-        For Each fld As cField In Table.Fields
-            fld.Render()
-        Next
     End Sub
 
 End Class
