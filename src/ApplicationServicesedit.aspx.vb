@@ -83,11 +83,11 @@ Public Class ApplicationServicesedit
 			' Options are written only when EditValue is an ArrayList. Otherwise the select is
 			' sent with no options.
 			If AspNetMaker9_Travel_System_Centralized.ew_IsArrayList(ApplicationServices.ApplicationID.EditValue) Then
-				alwrk = CType(ApplicationServices.ApplicationID.EditValue, System.Collections.ArrayList)
+				alwrk = ApplicationServices.ApplicationID.EditValue
 				For i As Integer = 0 To alwrk.Count - 1
 					' In each entry, index 0 holds the option value and index 1 holds the text
 					' shown to the user.
-					odwrk = CType(alwrk(i), System.Collections.Specialized.OrderedDictionary)
+					odwrk = alwrk(i)
 					' Every entry that matches gets selected, so duplicate values can mark more
 					' than one option.
 					If AspNetMaker9_Travel_System_Centralized.ew_SameStr(odwrk(0), ApplicationServices.ApplicationID.CurrentValue) Then
