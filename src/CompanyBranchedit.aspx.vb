@@ -134,7 +134,7 @@ Public Class CompanyBranchedit
             End If
             If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
             sSqlWrk &= " ORDER BY [Name_Unused] Asc"
-            sSqlWrk = AspNetMaker9_Travel_System_Centralized.cTEA.Encrypt(sSqlWrk, "ENCRYPTION_KEY_PLACEHOLDER")
+            sSqlWrk = AspNetMaker9_Travel_System_Centralized.cTEA.Encrypt(sSqlWrk, EW_ENCRYPTION_KEY)
             __w.Write(vbCrLf & "<input type=""hidden"" name=""s_x_CountryID"" id=""s_x_CountryID"" value=""")
             __w.Write(sSqlWrk)
             __w.Write(""">" & vbCrLf & "<input type=""hidden"" name=""lft_x_CountryID"" id=""lft_x_CountryID"" value="""">" & vbCrLf & "</span>")
@@ -177,7 +177,7 @@ Public Class CompanyBranchedit
             sWhereWrk = "[CountryID] IN ({filter_value})"
             If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
             sSqlWrk &= " ORDER BY [Name_Unused] Asc"
-            sSqlWrk = AspNetMaker9_Travel_System_Centralized.cTEA.Encrypt(sSqlWrk, "ENCRYPTION_KEY_PLACEHOLDER")
+            sSqlWrk = AspNetMaker9_Travel_System_Centralized.cTEA.Encrypt(sSqlWrk, EW_ENCRYPTION_KEY)
             __w.Write(vbCrLf & "<input type=""hidden"" name=""s_x_CityID"" id=""s_x_CityID"" value=""")
             __w.Write(sSqlWrk)
             __w.Write(""">" & vbCrLf & "<input type=""hidden"" name=""lft_x_CityID"" id=""lft_x_CityID"" value=""1"">" & vbCrLf & "</span>")
