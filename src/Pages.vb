@@ -110,7 +110,7 @@ Public Class cDeletePage
         MyBase.New(table)
     End Sub
 
-    Private ReadOnly Property KeyList() As String
+    Private ReadOnly Property SelectedRecords() As String
         Get
             Return "[dbo].[" & Table.TableName & "] WHERE [" & Table.KeyField.FldName & "] IN (" & ew_Params(RecKeys.Count) & ")"
         End Get
@@ -120,13 +120,13 @@ Public Class cDeletePage
         Dim request As HttpRequest = HttpContext.Current.Request
         Dim keys As String() = If(request.HttpMethod = "POST", request.Form, request.QueryString).GetValues("key_m")
         RecKeys.AddRange(If(If(keys, request.QueryString.GetValues(Table.KeyField.FldVar)), New String() {}))
-        If request.Form("a_delete") = "D" AndAlso Execute(Sub() ew_Execute("DELETE FROM " & KeyList, RecKeys.ToArray())) Then
+        If request.Form("a_delete") = "D" AndAlso Execute(Sub() ew_Execute("DELETE FROM " & SelectedRecords, RecKeys.ToArray())) Then
             Page_Terminate(Table.ReturnUrl)
         End If
     End Sub
 
     Public Function LoadRecordset() As DataTableReader
-        Dim rows As DataTable = ew_Execute("SELECT * FROM " & KeyList, RecKeys.ToArray())
+        Dim rows As DataTable = ew_Execute("SELECT * FROM " & SelectedRecords, RecKeys.ToArray())
         TotalRecs = rows.Rows.Count
         Return rows.CreateDataReader()
     End Function
